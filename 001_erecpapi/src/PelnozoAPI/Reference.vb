@@ -47,6 +47,10 @@ Namespace PelnozoAPI
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub UploadAllowanceCompletedEventHandler(ByVal sender As Object, ByVal e As UploadAllowanceCompletedEventArgs)
+    
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
     ''' TakeInvoiceNumber reply.
@@ -71,6 +75,10 @@ Namespace PelnozoAPI
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub TakeInvoiceNumberCompletedEventHandler(ByVal sender As Object, ByVal e As TakeInvoiceNumberCompletedEventArgs)
     
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
@@ -97,6 +105,10 @@ Namespace PelnozoAPI
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub RegisterInvoiceNumberCompletedEventHandler(ByVal sender As Object, ByVal e As RegisterInvoiceNumberCompletedEventArgs)
+    
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
     ''' QueryInvoiceStatus reply.
@@ -121,6 +133,10 @@ Namespace PelnozoAPI
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub QueryInvoiceStatusCompletedEventHandler(ByVal sender As Object, ByVal e As QueryInvoiceStatusCompletedEventArgs)
     
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
@@ -147,6 +163,10 @@ Namespace PelnozoAPI
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub UploadCancelInvoiceCompletedEventHandler(ByVal sender As Object, ByVal e As UploadCancelInvoiceCompletedEventArgs)
+    
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
     ''' QueryLoveCode reply.
@@ -171,6 +191,10 @@ Namespace PelnozoAPI
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub QueryLoveCodeCompletedEventHandler(ByVal sender As Object, ByVal e As QueryLoveCodeCompletedEventArgs)
     
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
@@ -197,6 +221,10 @@ Namespace PelnozoAPI
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub DateTimeSyncCompletedEventHandler(ByVal sender As Object, ByVal e As DateTimeSyncCompletedEventArgs)
+    
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
     ''' UploadCancelAllowance reply.
@@ -221,6 +249,10 @@ Namespace PelnozoAPI
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub UploadCancelAllowanceCompletedEventHandler(ByVal sender As Object, ByVal e As UploadCancelAllowanceCompletedEventArgs)
     
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
@@ -247,6 +279,10 @@ Namespace PelnozoAPI
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub UploadVoidInvoiceCompletedEventHandler(ByVal sender As Object, ByVal e As UploadVoidInvoiceCompletedEventArgs)
+    
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
     ''' QueryOfficeInfo reply.
@@ -271,6 +307,10 @@ Namespace PelnozoAPI
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub QueryOfficeInfoCompletedEventHandler(ByVal sender As Object, ByVal e As QueryOfficeInfoCompletedEventArgs)
     
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
@@ -297,6 +337,10 @@ Namespace PelnozoAPI
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub CheckInvoiceNumberCompletedEventHandler(ByVal sender As Object, ByVal e As CheckInvoiceNumberCompletedEventArgs)
+    
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
     ''' ApplyInvoiceNumber reply.
@@ -322,6 +366,10 @@ Namespace PelnozoAPI
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub ApplyInvoiceNumberCompletedEventHandler(ByVal sender As Object, ByVal e As ApplyInvoiceNumberCompletedEventArgs)
+    
     ''' <summary>
     ''' Same layout and throwing rules as UploadAllowanceCompletedEventArgs; Result is the
     ''' UploadInvoice reply.
@@ -346,5 +394,9 @@ Namespace PelnozoAPI
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub UploadInvoiceCompletedEventHandler(ByVal sender As Object, ByVal e As UploadInvoiceCompletedEventArgs)
     
 End Namespace
