@@ -30,9 +30,9 @@ Public Class recpCloud
         Dim signature_str, retcode, retmessage, process_id As String
         Dim uri As String = ""
         If tmode = "0" Then
-            uri = "https://boxtest.ecloudlife.com/customer/api/C0401" '測試
+            uri = Global.recpCloud.My.MySettings.Default.TestHost & "/customer/api/C0401" '測試
         Else
-            uri = "https://box.ecloudlife.com/customer/api/C0401" '正式
+            uri = Global.recpCloud.My.MySettings.Default.ProductionHost & "/customer/api/C0401" '正式
 
         End If
         Dim resData As System.Net.HttpWebResponse = Nothing
@@ -205,9 +205,9 @@ Public Class recpCloud
         Dim signature_str, retcode, retmessage, process_id As String
         Dim uri As String = ""
         If tmode = "0" Then
-            uri = "https://boxtest.ecloudlife.com/customer/api/C0501" '測試
+            uri = Global.recpCloud.My.MySettings.Default.TestHost & "/customer/api/C0501" '測試
         Else
-            uri = "https://box.ecloudlife.com/customer/api/C0501" '正式
+            uri = Global.recpCloud.My.MySettings.Default.ProductionHost & "/customer/api/C0501" '正式
 
         End If
         Dim resData As System.Net.HttpWebResponse = Nothing
@@ -305,9 +305,9 @@ Public Class recpCloud
         Dim signature_str, retcode, retmessage, process_id As String
         Dim uri As String = ""
         If tmode = "0" Then
-            uri = "https://boxtest.ecloudlife.com/customer/api/D0401" '測試
+            uri = Global.recpCloud.My.MySettings.Default.TestHost & "/customer/api/D0401" '測試
         Else
-            uri = "https://box.ecloudlife.com/customer/api/D0401" '正式
+            uri = Global.recpCloud.My.MySettings.Default.ProductionHost & "/customer/api/D0401" '正式
 
         End If
         Dim resData As System.Net.HttpWebResponse = Nothing
@@ -406,9 +406,9 @@ Public Class recpCloud
         Dim signature_str, retcode, retmessage, process_id As String
         Dim uri As String = ""
         If tmode = "0" Then
-            uri = "https://boxtest.ecloudlife.com/customer/api/D0501" '測試
+            uri = Global.recpCloud.My.MySettings.Default.TestHost & "/customer/api/D0501" '測試
         Else
-            uri = "https://box.ecloudlife.com/customer/api/D0501" '正式
+            uri = Global.recpCloud.My.MySettings.Default.ProductionHost & "/customer/api/D0501" '正式
 
         End If
         Dim resData As System.Net.HttpWebResponse = Nothing
@@ -500,9 +500,9 @@ Public Class recpCloud
 
         Dim uri As String = ""
         If tmode = "0" Then
-            uri = "https://boxtest.ecloudlife.com/customer/api/getProcessResult" '測試
+            uri = Global.recpCloud.My.MySettings.Default.TestHost & "/customer/api/getProcessResult" '測試
         Else
-            uri = "https://box.ecloudlife.com/customer/api/getProcessResult" '正式
+            uri = Global.recpCloud.My.MySettings.Default.ProductionHost & "/customer/api/getProcessResult" '正式
 
         End If
 
@@ -565,8 +565,8 @@ Public Class recpCloud
             obj = Newtonsoft.Json.Linq.JObject.Parse(resultJson)
 
             Dim dataText As String = obj("data").ToString()
-            dataText.Replace("[", "")
-            dataText.Replace("]", "")
+            dataText = dataText.Replace("[", "")
+            dataText = dataText.Replace("]", "")
             Dim dataObj As New Newtonsoft.Json.Linq.JObject
             dataObj = Newtonsoft.Json.Linq.JObject.Parse(dataText)
 
@@ -590,9 +590,9 @@ Public Class recpCloud
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
         Dim uri As String = ""
         If tmode = "0" Then
-            uri = "https://boxtest.ecloudlife.com/customer/api/getTracks" '測試
+            uri = Global.recpCloud.My.MySettings.Default.TestHost & "/customer/api/getTracks" '測試
         Else
-            uri = "https://box.ecloudlife.com/customer/api/getTracks" '正式
+            uri = Global.recpCloud.My.MySettings.Default.ProductionHost & "/customer/api/getTracks" '正式
 
         End If
 
