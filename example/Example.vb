@@ -12,7 +12,8 @@ Module Example
         Console.WriteLine("ApplyInvoiceNumber: " & applied)
         Dim taken As String = api.TakeInvoiceNumber(applied.Split("|"c)(1), "OFFICE1", "1", "POS1")
         Console.WriteLine("TakeInvoiceNumber:  " & taken)
-        Dim number As String = taken.Split("|"c)(1) & taken.Split("|"c)(2)
+        Dim block() As String = taken.Split("|"c)
+        Dim number As String = block(1) & block(2)
         Dim invoiceXml As String = "<Invoice><Main><InvoiceNumber>" & number & "</InvoiceNumber><InvoiceDate>" & invoiceDate & "</InvoiceDate></Main></Invoice>"
         Console.WriteLine("UploadInvoice:      " & api.UploadInvoice(invoiceXml, "OFFICE1", "1", "POS1"))
         Console.WriteLine("QueryInvoiceStatus: " & api.QueryInvoiceStatus(number, invoiceDate, "OFFICE1", "1", "POS1"))

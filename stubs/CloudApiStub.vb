@@ -60,11 +60,12 @@ Public Class CloudApiStub
             numbers.Add(number)
         Next
         For Each item As JObject In items
+            Dim number As String = CStr(item(numberName))
             If isVoid Then
-                kept(CStr(item(numberName)))("status") = "void"
+                kept(number)("status") = "void"
             Else
                 item("status") = "issued"
-                kept(CStr(item(numberName))) = item
+                kept(number) = item
             End If
         Next
         Dim processId As String = (processes.Count + 1).ToString()
