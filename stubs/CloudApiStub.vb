@@ -30,8 +30,7 @@ Public Class CloudApiStub
                     If processes.TryGetValue(CStr(request("process_id")), record) Then
                         Return New JObject From {{"result_code", "0"}, {"result_message", CStr(record("api")) & " " & CStr(record("numbers")) & " processed"}, {"data", New JArray(record)}}.ToString()
                     End If
-                    ' data still carries one (empty) record, since recpCloud parses it whatever the code
-                    Return New JObject From {{"result_code", "1"}, {"result_message", "unknown process_id"}, {"data", New JArray(New JObject())}}.ToString()
+                    Return New JObject From {{"result_code", "1"}, {"result_message", "unknown process_id"}, {"data", New JArray()}}.ToString()
                 Case "getTracks"
                     Dim length As Integer
                     If Not Integer.TryParse(CStr(request("length")), length) OrElse length <= 0 Then Return Failure("422", "length must be a positive number")

@@ -57,6 +57,7 @@ Public Class RecpCloudTests
     Public Sub SearchRecpReturnsTheResultOfAnUpload()
         Dim processId As String = Issue("CC00000001", "0", "").Split("/"c)(2)
         Assert.Equal("0/C0401 CC00000001 processed", cloud.searchRecp("0", StandIn.ApiKey, StandIn.Secret, processId))
+        Assert.Equal("1/unknown process_id", cloud.searchRecp("0", StandIn.ApiKey, StandIn.Secret, "no-such-process"))
     End Sub
 
     <Fact>

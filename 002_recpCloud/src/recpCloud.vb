@@ -165,6 +165,7 @@ Public Class recpCloud
             ' HttpWebRequest raises WebException for non-success HTTP statuses as well as network
             ' failures. In that case the response body is not parsed, and the caller receives
             ' exception text instead of a status string.
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return ex.ToString
         Finally
             ' Finally also runs on the success path, and it fills retcode, retmessage and
@@ -273,6 +274,7 @@ Public Class recpCloud
             End Using
 
         Catch ex As System.Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return ex.ToString
         Finally
             If Not resData Is Nothing Then
@@ -373,6 +375,7 @@ Public Class recpCloud
             End Using
 
         Catch ex As System.Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return ex.ToString
         Finally
             If Not resData Is Nothing Then
@@ -465,6 +468,7 @@ Public Class recpCloud
             End Using
 
         Catch ex As System.Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return ex.ToString
         Finally
             If Not resData Is Nothing Then
@@ -555,20 +559,20 @@ Public Class recpCloud
                 resultJson = readStream.ReadToEnd()
             End Using
         Catch ex As System.Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return ex.ToString
         End Try
 
         ' This parse sits outside the Try, and there is no "error" branch. The reply must contain
-        ' "data", "result_code" and "result_message", or an exception reaches the caller.
+        ' "data" (an array of records), "result_code" and "result_message", or an exception reaches
+        ' the caller.
         If Not resData Is Nothing Then
             Dim obj As New Newtonsoft.Json.Linq.JObject
             obj = Newtonsoft.Json.Linq.JObject.Parse(resultJson)
 
             Dim dataText As String = obj("data").ToString()
-            dataText = dataText.Replace("[", "")
-            dataText = dataText.Replace("]", "")
-            Dim dataObj As New Newtonsoft.Json.Linq.JObject
-            dataObj = Newtonsoft.Json.Linq.JObject.Parse(dataText)
+            Dim dataObj As New Newtonsoft.Json.Linq.JArray
+            dataObj = Newtonsoft.Json.Linq.JArray.Parse(dataText)
 
             ' The returned code and message come from the top-level keys.
             retcode = obj("result_code").ToString()
@@ -645,6 +649,7 @@ Public Class recpCloud
                 resultJson = readStream.ReadToEnd()
             End Using
         Catch ex As System.Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return ex.ToString
         End Try
 
