@@ -144,8 +144,7 @@ Public Class recpCloud
                 newUpdateRecp.invoice = invoice
                 newUpdateRecp.pos_id = cPosid
                 newUpdateRecp.timestamp = timestamp.ToString()
-                Dim newJosn = newUpdateRecp
-                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newJosn)
+                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newUpdateRecp)
 
                 'Write the json string and flush the stream.
                 swJSON.Write(jsonObj)
@@ -255,9 +254,8 @@ Public Class recpCloud
                 newUpdateRecp.api_key = api_key
                 newUpdateRecp.invoice = invoice
                 newUpdateRecp.timestamp = timestamp.ToString()
-                Dim newJosn = newUpdateRecp
 
-                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newJosn)
+                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newUpdateRecp)
 
                 'Write the json string and flush the stream.
                 swJSON.Write(jsonObj)
@@ -357,8 +355,7 @@ Public Class recpCloud
                 newUpdateRecp.api_key = api_key
                 newUpdateRecp.allowance = allowance
                 newUpdateRecp.timestamp = timestamp.ToString()
-                Dim newJosn = newUpdateRecp
-                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newJosn)
+                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newUpdateRecp)
 
                 'Write the json string and flush the stream.
                 swJSON.Write(jsonObj)
@@ -450,8 +447,7 @@ Public Class recpCloud
                 newUpdateRecp.api_key = api_key
                 newUpdateRecp.allowance = allowance
                 newUpdateRecp.timestamp = timestamp.ToString()
-                Dim newJosn = newUpdateRecp
-                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newJosn)
+                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newUpdateRecp)
 
                 'Write the json string and flush the stream.
                 swJSON.Write(jsonObj)
@@ -542,8 +538,7 @@ Public Class recpCloud
                 newSearch.api_key = api_key
                 newSearch.process_id = process_id
                 newSearch.timestamp = timestamp.ToString()
-                Dim newJosn = newSearch
-                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newJosn)
+                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newSearch)
 
                 'Write the json string and flush the stream.
                 swJSON.Write(jsonObj)
@@ -632,8 +627,7 @@ Public Class recpCloud
                 newRecp.inv_period = inv_period
                 newRecp.length = lenght
                 newRecp.timestamp = timestamp.ToString()
-                Dim newJosn = newRecp
-                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newJosn)
+                Dim jsonObj As String = Newtonsoft.Json.JsonConvert.SerializeObject(newRecp)
 
                 'Write the json string and flush the stream.
                 swJSON.Write(jsonObj)
