@@ -676,11 +676,11 @@ Public Class recpCloud
                 ' start, end, track, and every occurrence of the key word and of ":" is removed.
                 For i As Integer = 0 To tracksArray.Length - 1
                     If tracksArray(i).Contains("start") Then
-                        startno = tracksArray(i).ToString().Replace("start", "").Replace(":", "").Trim()
+                        startno = tracksArray(i).Replace("start", "").Replace(":", "").Trim()
                     ElseIf tracksArray(i).Contains("end") Then
-                        endno = tracksArray(i).ToString().Replace("end", "").Replace(":", "").Trim()
+                        endno = tracksArray(i).Replace("end", "").Replace(":", "").Trim()
                     ElseIf tracksArray(i).Contains("track") Then
-                        track = tracksArray(i).ToString().Replace("track", "").Replace(":", "").Trim()
+                        track = tracksArray(i).Replace("track", "").Replace(":", "").Trim()
                     End If
 
                 Next
