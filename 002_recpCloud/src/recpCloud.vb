@@ -710,12 +710,10 @@ Public Class recpCloud
         'Encoding SecretKey and Data 
         Dim EncodedSecretKey() As Byte = EncodeUtf8.GetBytes(HachKey)
         Dim EncodedData() As Byte = EncodeUtf8.GetBytes(StringToHash)
-        Dim DataHexString As String = BitConverter.ToString(EncodedData).Replace("-", String.Empty)
         'Calculating Hash 
         Dim HMACSHA1 As New System.Security.Cryptography.HMACSHA1(EncodedSecretKey)
         ' HMAC-SHA1 always yields 20 bytes.
         Dim hash As Byte() = HMACSHA1.ComputeHash(EncodedData)
-        Dim HashHexString As String = BitConverter.ToString(hash).Replace("-", String.Empty)
         Dim HashBase64 As String = Convert.ToBase64String(hash)
         ' 20 bytes encode to a 28-character Base64 string ending in one "=".
         Return HashBase64
