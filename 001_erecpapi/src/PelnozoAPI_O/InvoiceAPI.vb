@@ -76,7 +76,7 @@ Namespace PelnozoAPI_O
         
         ''' <summary>
         ''' Shadows, not Overrides: the credential logic below runs only when the property is
-        ''' reached through an InvokeAPI reference. Code that sets Url through a
+        ''' reached through an InvoiceAPI reference. Code that sets Url through a
         ''' SoapHttpClientProtocol reference skips it.
         ''' </summary>
         Public Shadows Property Url() As String
